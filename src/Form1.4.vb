@@ -31,6 +31,25 @@ Partial Public Class Form1
         Me.Cursor = Cursors.Default
     End Sub
 
+    ''' <summary>
+    ''' Reads a data file into the model. With iremeshcode 0 the file is chosen with OpenFileDialog1
+    ''' and its name kept in FNAME (a cancel changes nothing); otherwise FNAME is read again. The
+    ''' drawing box is set from PictureBox1 and the mesh scaled to it; nothing is drawn.
+    ''' </summary>
+    Public Sub dataread()
+        If iremeshcode = 0 Then
+            OpenFileDialog1.Filter = "データファイル(*.da?)|*.da?"
+            If OpenFileDialog1.ShowDialog() <> DialogResult.OK Then Exit Sub
+            FNAME = OpenFileDialog1.FileName
+        End If
+        fileinput()
+        xg1 = 0.06 * PictureBox1.Width
+        yg1 = 0.08 * PictureBox1.Height
+        xg2 = 0.86 * PictureBox1.Width
+        yg2 = 0.88 * PictureBox1.Height
+        scaleset()
+    End Sub
+
     '    ↓    ↓    ↓    ↓    ↓    ↓    ↓    ファイル入力処理
     Public Sub fileinput()
 
@@ -45,10 +64,10 @@ Partial Public Class Form1
 
         path = My.Computer.FileSystem.CurrentDirectory
 
-        ' Reads femtemp: the counts np, nm, ne, nb, nf, then nodes (number, x, y), materials
+        ' Reads FNAME: the counts np, nm, ne, nb, nf, then nodes (number, x, y), materials
         ' (number, E, Poisson ratio, thickness), elements (number, three nodes, material),
         ' supports (node, x flag, x value, y flag, y value), loads (node, fx, fy) and a title.
-        FileOpen(1, "femtemp", OpenMode.Input, OpenAccess.Default, OpenShare.Default)
+        FileOpen(1, FNAME, OpenMode.Input, OpenAccess.Default, OpenShare.Default)
         Input(1, np)
         Input(1, nm)
         Input(1, ne)
@@ -79,6 +98,7 @@ Partial Public Class Form1
             Input(1, yyy)
             xx(i) = xxx
             yy(i) = yyy
+            If i = 1 Then xmin = xxx : xmax = xxx : ymin = yyy : ymax = yyy
             If xx(ipp) > xmax Then xmax = xx(ipp)
             If yy(ipp) > ymax Then ymax = yy(ipp)
             If xx(ipp) < xmin Then xmin = xx(ipp)
@@ -136,7 +156,8 @@ Partial Public Class Form1
             Input(1, uu)
             Input(1, i2)
             Input(1, vv)
-            ib(i) = i1
+            ib(i) = ipp
+            Me.uu(ipp) = uu : Me.vv(ipp) = vv
             ' A nonzero flag fixes that DOF to the value given.
             ifix(2 * ipp - 1) = i1
             ifix(2 * ipp) = i2
@@ -162,8 +183,6 @@ Partial Public Class Form1
         End If
         Input(1, NAME1)
         FileClose(1)
-
-        draw1()
     End Sub
     '    ↑    ↑    ↑    ↑    ↑    ↑    ↑    ファイル入力
 
