@@ -377,8 +377,11 @@ Partial Public Class Form1
         Dim xxx(30000)
         Dim yyy(30000)
         ' The best gap starts at idiff from the current numbering. A start is kept only if it
-        ' stays below this.
+        ' stays below this; if none is, jnt keeps the current numbering.
         idelt = idiff
+        For m = 1 To np
+            jnt(m) = m
+        Next m
         For n = 1 To np
             For ns = 1 To np
                 jnn(ns) = 0
@@ -431,10 +434,20 @@ Partial Public Class Form1
         Next m
 
         ' Coordinates are scattered through the temporaries, so node jnt(m) gets the old node m's
-        ' position.
+        ' position. Restraints and loads move with their nodes.
+        Dim ifix0 = ifix.Clone(), tf10 = tf1.Clone(), uu0 = uu.Clone(), vv0 = vv.Clone()
         For m = 1 To np
             xxx(jnt(m)) = xx(m)
             yyy(jnt(m)) = yy(m)
+            ifix(2 * jnt(m) - 1) = ifix0(2 * m - 1) : ifix(2 * jnt(m)) = ifix0(2 * m)
+            tf1(2 * jnt(m) - 1) = tf10(2 * m - 1) : tf1(2 * jnt(m)) = tf10(2 * m)
+            uu(jnt(m)) = uu0(m) : vv(jnt(m)) = vv0(m)
+        Next m
+        For m = 1 To nb
+            ib(m) = jnt(ib(m))
+        Next m
+        For m = 1 To nf
+            ff(m) = jnt(ff(m))
         Next m
 
         For m = 1 To np

@@ -175,7 +175,7 @@ Partial Public Class Form1
     Private Sub リセットToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles リセットToolStripMenuItem.Click
         Dim i As Integer
 
-        ' Only the flags are cleared. Old uu, vv and tf1 values remain, but with nb and nf at zero
+        ' The flags and the loads are cleared. Old uu and vv values remain, but with nb at zero
         ' they are no longer written out.
         For i = 1 To np
             ib(i) = 0
@@ -185,7 +185,7 @@ Partial Public Class Form1
             bccode(i) = 0
             ifix(2 * i - 1) = 0
             ifix(2 * i) = 0
-
+            tf1(2 * i - 1) = 0 : tf1(2 * i) = 0
         Next i
 
         nf = 0

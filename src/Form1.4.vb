@@ -6,7 +6,11 @@ Partial Public Class Form1
     Public xmin, ymin As Object
 
     Public Sub femanal()
-        ' skyline1 overwrites tf. The file loads kept in tf1 are copied back for loaded nodes.
+        ' skyline1 overwrites tf. tf is cleared and the loads kept in tf1 are copied back for
+        ' loaded nodes.
+        For i = 1 To np2
+            tf(i) = 0
+        Next
         If nf <> 0 Then
             For i = 1 To nf
                 tf(2 * ff(i) - 1) = tf1(2 * ff(i) - 1)
@@ -16,18 +20,21 @@ Partial Public Class Form1
         For i = 1 To nb
             tu(2 * ib(i) - 1) = uu(ib(i))
             tu(2 * ib(i)) = vv(ib(i))
+            tu0(2 * ib(i) - 1) = uu(ib(i))
+            tu0(2 * ib(i)) = vv(ib(i))
         Next
         ' Order matters: alloc builds the profile, fmtk fills tk up to lo(np2), fix1 applies
-        ' supports, and skyline1 solves into tu.
+        ' supports, and skyline1 solves into tu. output1 comes last, so its largest Mises stress
+        ' stays in the status bar.
         Me.Cursor = Cursors.WaitCursor
         alloc()
         fmtk()
         fix1()
         skyline1()
-        output1()
         nodeflag = 0 : elmflag = 0
         draw1()
         deformed()
+        output1()
         Me.Cursor = Cursors.Default
     End Sub
 

@@ -179,7 +179,7 @@ Partial Public Class Form1
         Print(1, vbCrLf)
         Print(1, vbCrLf)
         Print(1, "*************************************************", vbCrLf)
-        Print(1, SPC(2), name0, SPC(3), Now & vbCrLf)
+        Print(1, SPC(2), NAME1, SPC(3), Now & vbCrLf)
         Print(1, "*************************************************", vbCrLf)
         ' The file is closed before the editor is launched so the report is complete when it
         ' opens.

@@ -68,7 +68,7 @@ Partial Public Class Form1
                     Stop
                 End If
             Next
-            dxy = Math.Abs(xmax - ymax)
+            dxy = Math.Abs(xmax - xmin)
             If Math.Abs(ymax - ymin) > dxy Then
                 dxy = Math.Abs(ymax - ymin)
             End If
@@ -114,8 +114,8 @@ Partial Public Class Form1
                 ifix(2 * in5) = in2
 
 
-                tu(2 * in5 - 1) = t1
-                tu(2 * in5) = t2
+                uu(in5) = t1
+                vv(in5) = t2
                 ib(i) = in5
             Next
             ' A load record holds the node and its x and y force, which are kept in tf1.
@@ -128,7 +128,7 @@ Partial Public Class Form1
                     tf1(2 * in6 - 1) = y1 : tf1(2 * in6) = y2
                 Next
             End If
-            Input(1, name0)
+            Input(1, NAME1)
 
             FileClose(1)
             '
@@ -157,7 +157,7 @@ Partial Public Class Form1
             xoff = (xg1 * xmax - xg2 * xmin) / (xmax - xmin)
             sy = (yg1 - yg2) / (ymax - ymin)
             yoff = (yg2 * ymax - yg1 * ymin) / (ymax - ymin)
-            dxy = Math.Abs(xmax - ymax)
+            dxy = Math.Abs(xmax - xmin)
             If Math.Abs(ymax - ymin) > dxy Then
                 dxy = Math.Abs(ymax - ymin)
             End If
