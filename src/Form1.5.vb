@@ -150,7 +150,7 @@ Partial Public Class Form1
             wult(dmat, db, bdb, 6, 3, 6)
             sult(ss, bdb, 6)
             vult(db, sssss, strain, 3, 6)
-            xsi = strain(1) : yeta = strain(2) : zeta = strain(3) / 2
+            xsi = strain(1) : yeta = strain(2) : zeta = strain(3)
             ' Equal normal values would make the atan argument blow up, so the principal angle is
             ' set to 45° instead; on Single values this acts as an equality test.
             If Math.Abs(xsi - yeta) < 1.0E-30 Then

@@ -56,9 +56,9 @@ Partial Public Class Form1
         ' dstress
         dstress = (stressmaxe - stressmine) / nlevel
 
-        ' The spread is judged relative to the maximum: a range under 1e-7 of stressmaxe counts as
-        ' uniform. In that case the picture stays cleared and no scale or status text is drawn.
-        If Math.Abs(dstress / stressmaxe) <= 1.0E-07 Then
+        ' The spread is judged relative to the maximum: a band under 1e-7 of stressmaxe, or an
+        ' all-zero field, counts as uniform. In that case the picture stays cleared and no scale or status text is drawn.
+        If Math.Abs(dstress) <= 1.0E-07 * Math.Abs(stressmaxe) Then
             MessageBox.Show("Uniform color ( We have no need to plot contourmap !! )")
 
             Return
@@ -325,7 +325,7 @@ Partial Public Class Form1
         ' dstress
         dstress = (stressmaxe - stressmine) / nlevel
 
-        If Math.Abs(dstress / stressmaxe) <= 1.0E-07 Then
+        If Math.Abs(dstress) <= 1.0E-07 * Math.Abs(stressmaxe) Then
             MessageBox.Show("Uniform color ( We have no need to plot contourmap !! )")
 
             Return
