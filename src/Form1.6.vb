@@ -57,7 +57,8 @@ Partial Public Class Form1
         dstress = (stressmaxe - stressmine) / nlevel
 
         ' The spread is judged relative to the maximum: a band under 1e-7 of stressmaxe, or an
-        ' all-zero field, counts as uniform. In that case the picture stays cleared and no scale or status text is drawn.
+        ' all-zero field, counts as uniform. In that case the picture stays cleared and no scale
+        ' or status text is drawn.
         If Math.Abs(dstress) <= 1.0E-07 * Math.Abs(stressmaxe) Then
             MessageBox.Show("Uniform color ( We have no need to plot contourmap !! )")
 
