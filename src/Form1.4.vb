@@ -112,7 +112,7 @@ Partial Public Class Form1
             If yy(ipp) < ymin Then ymin = yy(ipp)
             ' Nodes, materials and elements must be numbered 1, 2, 3 in order, or reading stops.
             If i <> ipp Then
-                MessageBox.Show("節点データエラー  節点No= " & nn)
+                MessageBox.Show("節点データエラー  節点No= " & ipp)
                 Stop
             End If
         Next i
