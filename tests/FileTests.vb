@@ -64,6 +64,9 @@ Public Class FileTests
     ''' </summary>
     <Fact>
     Public Sub ExitEndsTheProgram()
+        ' Sends the X server the closing of the windows that earlier tests left behind, which
+        ' would otherwise still be found by their name below.
+        Application.DoEvents()
         Dim exe = GetType(Form1).Assembly.Location
         Using p = Diagnostics.Process.Start("mono", """" & exe & """")
             Dim xdotool = Sub(args As String) Diagnostics.Process.Start("xdotool", args).WaitForExit(20000)
