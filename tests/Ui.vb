@@ -14,6 +14,9 @@ Module Ui
     Sub New()
         ' An exception in a dialog's loop then fails the test instead of opening Mono's error dialog.
         Application.SetUnhandledExceptionMode(UnhandledExceptionMode.ThrowException)
+        ' Mono's file dialog opens the folder it remembers or, where that is gone, the desktop
+        ' folder; where that is missing too, it stops on a message box that no test answers.
+        Environment.SetEnvironmentVariable("XDG_DESKTOP_DIR", Root)
     End Sub
 
     ''' <summary>
