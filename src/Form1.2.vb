@@ -416,6 +416,9 @@ Partial Public Class Form1
                     If index = np Then Exit Do
                 End If
                 i = i + 1
+                ' The queue ran out first: the elements do not join every node to this start, so
+                ' it cannot number them all and is passed over.
+                If i > index Then GoTo 321
             Loop
             ' This start beat the best, so its numbering goes into jnt as old-to-new,
             ' jnt(old)=new.

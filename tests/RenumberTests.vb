@@ -39,5 +39,13 @@ Public Class RenumberTests
             Assert.Equal({0.0F, 10.0F, 0.0F}, Arr(Of Single)(f, "xx").Skip(1).Take(3))
             Assert.Equal("( 総節点数 = 3 , 総要素数 = 1 , バンド幅 = 6 )", f.ToolStripStatusLabel1.Text)
         End Using
+        ' Two triangles that share no node: no start reaches every node.
+        Using f = Start()
+            Read(f, Model("6 , 1 , 2 , 0 , 0", "1 , 0 , 0", "2 , 20 , 0", "3 , 30 , 0", "4 , 10 , 0", "5 , 20 , 10", "6 , 0 , 10",
+                          "1 , 210000 , 0.3 , 1", "1 , 1 , 4 , 6 , 1", "2 , 2 , 3 , 5 , 1", "two parts"))
+            f.要素番号節点番号非表示ToolStripMenuItem.PerformClick()
+            Assert.Equal({1, 4, 6, 2, 3, 5}, {1, 2}.SelectMany(Function(e) {"ii", "jj", "kk"}.Select(Function(c) Arr(Of Integer)(f, c)(e))))
+            Assert.Equal("( 総節点数 = 6 , 総要素数 = 2 , バンド幅 = 12 )", f.ToolStripStatusLabel1.Text)
+        End Using
     End Sub
 End Class
