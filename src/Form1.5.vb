@@ -52,7 +52,7 @@ Partial Public Class Form1
         Print(1, "        ====== 材  料  デ  ー  タ ======" & vbCrLf)
         Print(1, "材料番号    ヤング率    ポアソン比    板  厚" & vbCrLf)
         For n = 1 To nm
-            Print(1, mm(n), Space(3) & ee(n), pp(n), hh(n), vbCrLf)
+            Print(1, n, Space(3) & ee(n), pp(n), hh(n), vbCrLf)
         Next n
         Print(1, vbCrLf)
         Print(1, vbCrLf)
