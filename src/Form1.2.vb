@@ -119,6 +119,7 @@ Partial Public Class Form1
         ' A new bitmap is made on every call, so the picture follows the current box size.
         bmp = New Bitmap(PictureBox1.Width, PictureBox1.Height)
         PictureBox1.Image = bmp
+        If g IsNot Nothing Then g.Dispose()
         g = Graphics.FromImage(PictureBox1.Image)
         Dim mypen1 As New Pen(Color.Black, 1.5F)
         g.Clear(Color.White)
@@ -190,6 +191,7 @@ Partial Public Class Form1
         ToolStripStatusLabel1.Text = "( 総節点数 = " & np & " , " &
                                                     "総要素数 = " & ne & " , " &
                                                         "バンド幅 = " & ibandwidth & " )"
+        mypen1.Dispose() : mypen2.Dispose()
 
     End Sub
     ''' <summary>
@@ -200,6 +202,7 @@ Partial Public Class Form1
         Dim jx1, jx2, jx3, jy1, jy2, jy3 As Single
         bmp = New Bitmap(PictureBox1.Width, PictureBox1.Height)
         PictureBox1.Image = bmp
+        If g IsNot Nothing Then g.Dispose()
         g = Graphics.FromImage(PictureBox1.Image)
         Dim mypen1 As New Pen(Color.Black, 1.5F)
         g.Clear(Color.White)
@@ -271,6 +274,7 @@ Partial Public Class Form1
         ToolStripStatusLabel1.Text = "( 総節点数 = " & np & " , " &
                                                     "総要素数 = " & ne & " , " &
                                                         "バンド幅 = " & ibandwidth & " )"
+        mypen1.Dispose() : mypen2.Dispose()
     End Sub
     Private Sub 番号非表示ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 要素番号節点番号非表示ToolStripMenuItem.Click
         elmcode = 0

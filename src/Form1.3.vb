@@ -12,6 +12,8 @@ Partial Public Class Form1
         bmp = New Bitmap(PictureBox1.Width, PictureBox1.Height)
 
         PictureBox1.Image = bmp
+        ' The Graphics that the caller made for the picture box is released before g is reused.
+        g.Dispose()
         g = Graphics.FromImage(PictureBox1.Image)
 
         Dim xi, yj, xi0, yj0 As Single

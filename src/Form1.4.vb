@@ -247,6 +247,7 @@ Partial Public Class Form1
             g.DrawLine(pen1, xxx2, yyy2, xxx3, yyy3)
             g.DrawLine(pen1, xxx3, yyy3, xxx1, yyy1)
         Next i
+        pen1.Dispose()
         ToolStripStatusLabel1.Text = " ■最大変位 = " & ax & " (節点番号 " & n & " , " & xy & " 方向)"
 
     End Sub

@@ -61,6 +61,7 @@ Partial Public Class Form1
         ' or status text is drawn.
         If Math.Abs(dstress) <= 1.0E-07 * Math.Abs(stressmaxe) Then
             MessageBox.Show("Uniform color ( We have no need to plot contourmap !! )")
+            For k = 1 To nlevel : mybrush1(k).Dispose() : Next k
 
             Return
         End If
@@ -273,6 +274,7 @@ Partial Public Class Form1
         End If
         g.DrawString(char1, myfont1, Brushes.Black, xp1, yp1 - 0.6 * hrec2)
         ToolStripStatusLabel1.Text = " ■最大応力 ( " & char1 & " ) = " & Format(stressmax(CInt(stresslabel)), "0.0000e+00") & " ( 節点番号 " & stressmaxnode(CInt(stresslabel)) & " )"
+        For k = 1 To nlevel : mybrush1(k).Dispose() : Next k
 
 
     End Sub
@@ -328,6 +330,7 @@ Partial Public Class Form1
 
         If Math.Abs(dstress) <= 1.0E-07 * Math.Abs(stressmaxe) Then
             MessageBox.Show("Uniform color ( We have no need to plot contourmap !! )")
+            For k = 1 To nlevel : mybrush1(k).Dispose() : Next k
 
             Return
         End If
@@ -529,6 +532,7 @@ Partial Public Class Form1
         End If
         g.DrawString(char1, myfont1, Brushes.Black, xp1, yp1 - 0.6 * hrec2)
         ToolStripStatusLabel1.Text = " ■最大応力 ( " & char1 & " ) = " & Format(stressmax(CInt(stresslabel)), "0.0000e+00") & " ( 節点番号 " & stressmaxnode(CInt(stresslabel)) & " )"
+        For k = 1 To nlevel : mybrush1(k).Dispose() : Next k
 
 
     End Sub

@@ -211,6 +211,7 @@ Partial Public Class Form1
         bmp = New Bitmap(PictureBox1.Width, PictureBox1.Height)
         'あたらしくﾋﾞｯﾄﾏｯﾌﾟを作る
         PictureBox1.Image = bmp   'あたらしくﾋﾞｯﾄﾏｯﾌﾟを作る
+        If g IsNot Nothing Then g.Dispose()
         g = Graphics.FromImage(PictureBox1.Image)  'pictureboxから画像を作る.
         Dim myPen1 As New Pen(Color.Black, 1.5)
         'ペンの幅を太くする
@@ -298,6 +299,7 @@ Partial Public Class Form1
                 drawloadvec(x1, y1, tf1(2 * ff(cont) - 1), tf1(2 * ff(cont)))
             Next cont
         End If
+        myPen1.Dispose()
 
     End Sub
 
