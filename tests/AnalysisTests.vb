@@ -86,6 +86,8 @@ Public Class AnalysisTests
         Using f = Start(dir)
             f.リスタートToolStripMenuItem.PerformClick()
             Assert.Equal(tu, Arr(Of Single)(f, "tu").Take(55))
+            ' The plate's extent, which scales the deformed shape, is its length.
+            Assert.Equal(80.0F, Value(f, "dxy"))
             Assert.True(f.応力表示SToolStripMenuItem.Enabled)
             ' The report from its counts to its title line, where its white space may differ.
             Dim body = Function(r As String) Text.RegularExpressions.Regex.Replace(r.Substring(r.IndexOf("総 節 点 数"), r.IndexOf("sample plate 80 x 20 pulled along its right edge") - r.IndexOf("総 節 点 数")), "\s+", " ")
@@ -118,6 +120,14 @@ Public Class AnalysisTests
             f.SigmaxToolStripMenuItem.PerformClick()
             Assert.NotNull(said)
             Assert.DoesNotContain("最大応力", f.ToolStripStatusLabel1.Text)
+            ' So is the map that the wheel redraws.
+            said = Nothing
+            Answer(Of Form)(Sub(d)
+                                said = d.Text
+                                d.Close()
+                            End Sub)
+            Raise(f, "OnMouseWheel", New MouseEventArgs(MouseButtons.None, 0, 300, 200, 120))
+            Assert.NotNull(said)
         End Using
     End Sub
 

@@ -18,6 +18,10 @@ Public Class FileTests
             f.読み込みToolStripMenuItem.PerformClick()
             Assert.Equal(27, Value(f, "np"))
             Assert.Equal(Sample, Value(f, "FNAME"))
+
+            ' A second model, away from the origin, has an extent of its own.
+            Read(f, Model("3 , 1 , 1 , 0 , 0", "1 , 100 , 50", "2 , 110 , 50", "3 , 100 , 55", "1 , 210000 , 0.3 , 1", "1 , 1 , 2 , 3 , 1", "small"))
+            Assert.Equal(10.0F, Value(f, "dxy"))
         End Using
     End Sub
 
