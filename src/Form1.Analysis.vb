@@ -194,8 +194,8 @@ Partial Public Class Form1
     '    ↑    ↑    ↑    ↑    ↑    ↑    ↑    ファイル入力
 
     Public Sub deformed()
-        ' a1 and x hold each node's deformed x and y, indexed by node number up to 30000.
-        Dim a As Single, a1(30000) As Single, x(30000) As Single
+        ' a1 and x hold each node's deformed x and y, indexed by node number up to mxnd.
+        Dim a As Single, a1(mxnd) As Single, x(mxnd) As Single
         Dim xx1, xx2, xx3, yy1, yy2, yy3, xxx1, xxx2, xxx3, yyy1, yyy2, yyy3 As Single
         Dim c As Single, a2 As Single, ax As Single
         Dim i, n As Integer, n2 As Integer

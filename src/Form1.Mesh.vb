@@ -370,16 +370,16 @@ Partial Public Class Form1
     ''' <summary>
     ''' Tries every node as a breadth-first start and numbers nodes in visiting order. It keeps the
     ''' start whose largest gap between a node and its newly numbered neighbours is smallest. Local
-    ''' arrays of size 30000 bound np.
+    ''' arrays of size mxnd bound np.
     ''' </summary>
     Private Sub optnum()
         Dim i, n, m1, ns, jump, index, node, ml, k1, idelt, ndel As Integer
         Dim k, m, nnode1, nd, ifound, inode As Integer
         Dim jnn() As Object
-        Dim queue(30000)
-        ReDim jnn(30000)
-        Dim xxx(30000)
-        Dim yyy(30000)
+        Dim queue(mxnd)
+        ReDim jnn(mxnd)
+        Dim xxx(mxnd)
+        Dim yyy(mxnd)
         ' The best gap starts at idiff from the current numbering. A start is kept only if it
         ' stays below this; if none is, jnt keeps the current numbering.
         idelt = idiff

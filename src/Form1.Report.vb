@@ -203,9 +203,9 @@ Partial Public Class Form1
             Rc = Shell(AppPath2 + fnameto, AppWinStyle.NormalFocus)
         End If
 
-        ' Arrays are indexed 1..np, so np may not exceed 30000.
-        ReDim r(30001)
-        ReDim p(30001)
+        ' Arrays are indexed 1..np, so np may not exceed mxnd.
+        ReDim r(mxnd + 1)
+        ReDim p(mxnd + 1)
 
         'sigma(nt, 1) = equivalent (Mises) stress
         'sigma(nt, 2) = x-

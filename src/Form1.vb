@@ -21,12 +21,8 @@ Partial Public Class Form1
     Friend WithEvents 送金登録ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
 
     Const mxelm = 40000
-    ''' <summary>
-    ''' mxnd4 and mxnd8 are literals equal to four and eight times mxnd, so changing mxnd does not
-    ''' update them.
-    ''' </summary>
-    Const mxnd4 = 120000
-    Const mxnd8 = 240000
+    Const mxnd4 = 4 * mxnd
+    Const mxnd8 = 8 * mxnd
 
     Dim xx(mxnd) As Single
     Dim yy(mxnd) As Single
