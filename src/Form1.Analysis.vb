@@ -67,9 +67,6 @@ Partial Public Class Form1
         Dim nn As Integer
         Dim uu As Single, vv As Single
         Dim fx As Single, fy As Single
-        Dim path As String
-
-        path = My.Computer.FileSystem.CurrentDirectory
 
         ' Reads FNAME: the counts np, nm, ne, nb, nf, then nodes (number, x, y), materials
         ' (number, E, Poisson ratio, thickness), elements (number, three nodes, material),
@@ -300,7 +297,7 @@ Partial Public Class Form1
         For iel = 2 To np2
             ' lo(i) is the position of row i's diagonal in tk, and row i stores i-io(i)+1 terms.
             ' Example: io(1..3)=1 gives lo = 1, 3, 6.
-            lo(iel) = lo(iel - 1) + (CLng(iel) - io(iel)) + 1
+            lo(iel) = lo(iel - 1) + (iel - io(iel)) + 1
         Next iel
 
         ' lo(np2) is the total length of tk.

@@ -16,7 +16,7 @@ Partial Public Class Form1
         g.Dispose()
         g = Graphics.FromImage(PictureBox1.Image)
 
-        Dim xi, yj, xi0, yj0 As Single
+        Dim xi, yj As Single
 
         For ii = 1 To nf
             xi = xxgr0(ff(ii))
@@ -43,11 +43,9 @@ Partial Public Class Form1
         y2 = y + h
 
         For ii0 = 1 To np
-            xi0 = xxgr0(ii0)
-            yj0 = yygr0(ii0)
             xi = xxgr0(ii0)
             yj = yygr0(ii0)
-            If xi0 > x1 And xi0 < x2 And yj0 > y1 And yj0 < y2 Then
+            If xi > x1 And xi < x2 And yj > y1 And yj < y2 Then
                 ' Nodes strictly inside the box are picked; a node lying exactly on an edge is
                 ' not. The new entry is appended after the marks above were drawn.
                 If dispflag = 1 Then    'Boundary Condition
@@ -85,8 +83,6 @@ Partial Public Class Form1
                         ' pair is overwritten with the latest fx and fy.
                         nf = nf + 1
                         ff(nf) = ii0
-                        tf1(2 * ff(nf) - 1) = fx
-                        tf1(2 * ff(nf)) = fy
                         tf1(2 * ff(nf) - 1) = fx
                         tf1(2 * ff(nf)) = fy
                         ldcode(ii0) = 1
@@ -140,8 +136,6 @@ Partial Public Class Form1
 
     Public Sub drawfixmark(ByVal x1, ByVal y1, ByVal ifx1, ByVal ifx2)
         Dim alpha, x2, y2, x3, y3 As Single
-        Dim x2gr, y2gr, x3gr, y3gr As Single
-        Dim x4gr, y4gr As Single
         ' The triangle is about 1.2 percent of the picture width, which is 6 px for a width of
         ' 500.
         alpha = 0.012 * PictureBox1.Width
@@ -162,12 +156,6 @@ Partial Public Class Form1
             y2 = y1 + (alpha * Math.Cos(20 / 180 * 3.14159))
             x3 = x1 - (alpha * Math.Sin(20 / 180 * 3.14159))
             y3 = y1 + (alpha * Math.Cos(20 / 180 * 3.14159))
-            x2gr = x1 * sx + xoff
-            y2gr = y1 * sy + yoff
-            x3gr = x2 * sx + xoff
-            y3gr = y2 * sy + yoff
-            x4gr = x3 * sx + xoff
-            y4gr = y3 * sy + yoff
             g.DrawLine(Pens.Blue, x1, y1, x2, y2)
             g.DrawLine(Pens.Blue, x2, y2, x3, y3)
             g.DrawLine(Pens.Blue, x3, y3, x1, y1)
@@ -183,7 +171,6 @@ Partial Public Class Form1
             ib(i) = 0
             ldcode(i) = 0
             ff(i) = 0
-            ldcode(i) = 0
             bccode(i) = 0
             ifix(2 * i - 1) = 0
             ifix(2 * i) = 0

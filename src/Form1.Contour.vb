@@ -111,11 +111,9 @@ Partial Public Class Form1
             point2(0) = New Point(CInt(xp1), CInt(yp1))
             point2(1) = New Point(CInt(xp2), CInt(yp2))
             point2(2) = New Point(CInt(xp21), CInt(yp21))
-            Dim points2 As Point()
-            points2 = point2
             ' Paint the whole triangle in the lowest node's colour first. Each higher band is
             ' painted over it afterwards, so this fill must come before the loop.
-            g.FillPolygon(mybrush1(ncode2), points2)
+            g.FillPolygon(mybrush1(ncode2), point2)
 
 
             ' This is skipped when all three nodes share one stress. That also keeps the i-k
@@ -182,11 +180,9 @@ Partial Public Class Form1
                         point1(0) = New Point(CInt(xp1), CInt(yp1))
                         point1(1) = New Point(CInt(xp2), CInt(yp2))
                         point1(2) = New Point(CInt(xp21), CInt(yp21))
-                        Dim points As Point()
-                        points = point1
                         ' Later passes draw higher levels over smaller regions. The last fill left
                         ' at any point is therefore the band that point lies in.
-                        g.FillPolygon(mybrush1(ncode2), points)
+                        g.FillPolygon(mybrush1(ncode2), point1)
                     End If
                     If nnp2 = 4 Then
 
@@ -195,9 +191,7 @@ Partial Public Class Form1
                         point1(1) = New Point(CInt(xp2), CInt(yp2))
                         point1(2) = New Point(CInt(xp21), CInt(yp21))
                         point1(3) = New Point(CInt(xfirst2), CInt(yfirst2))
-                        Dim points As Point()
-                        points = point1
-                        g.FillPolygon(mybrush1(ncode2), points)
+                        g.FillPolygon(mybrush1(ncode2), point1)
 
                     End If
 
@@ -211,7 +205,7 @@ Partial Public Class Form1
             yp1 = sy * yy(n3) + yoff
             ' Only the node numbered stressmaxnode for this component gets the "Max" mark, drawn
             ' at its picture position.
-            If n3 = stressmaxnode(CInt(stresslabel)) Then
+            If n3 = stressmaxnode(level1) Then
                 g.DrawString("Max", myfont2, Brushes.Black, xp1, yp1)
 
             End If
@@ -219,7 +213,6 @@ Partial Public Class Form1
         Next n3
         ' スケール
         Dim wrec2, hrec2 As Single
-        Dim xrec2, yrec2 As Single
         Dim xp22, yp22 As Single
         Dim xp23, yp23 As Single
         Dim xp24, yp24 As Single
@@ -229,10 +222,8 @@ Partial Public Class Form1
         wrec2 = PictureBox1.Width / 50
         hrec2 = PictureBox1.Height / 2 / 10
 
-        xrec2 = 0.88 * PictureBox1.Width
-        yrec2 = 0.25 * PictureBox1.Height
-        xp1 = xrec2
-        yp1 = yrec2
+        xp1 = 0.88 * PictureBox1.Width
+        yp1 = 0.25 * PictureBox1.Height
         ' Labels run from stressmaxe at the top (red) downward. nlevel / 10 is 1, so each step
         ' subtracts one dstress.
         stressmin = stressmaxe
@@ -273,7 +264,7 @@ Partial Public Class Form1
             char1 = "Tau_xy".ToCharArray()
         End If
         g.DrawString(char1, myfont1, Brushes.Black, xp1, yp1 - 0.6 * hrec2)
-        ToolStripStatusLabel1.Text = " ■最大応力 ( " & char1 & " ) = " & Format(stressmax(CInt(stresslabel)), "0.0000e+00") & " ( 節点番号 " & stressmaxnode(CInt(stresslabel)) & " )"
+        ToolStripStatusLabel1.Text = " ■最大応力 ( " & char1 & " ) = " & Format(stressmax(level1), "0.0000e+00") & " ( 節点番号 " & stressmaxnode(level1) & " )"
         For k = 1 To nlevel : mybrush1(k).Dispose() : Next k
 
 
@@ -391,9 +382,7 @@ Partial Public Class Form1
             point2(0) = New Point(CInt(xp1), CInt(yp1))
             point2(1) = New Point(CInt(xp2), CInt(yp2))
             point2(2) = New Point(CInt(xp21), CInt(yp21))
-            Dim points2 As Point()
-            points2 = point2
-            g.FillPolygon(mybrush1(ncode2), points2)
+            g.FillPolygon(mybrush1(ncode2), point2)
 
 
             If stress(i, level1) <> stress(k, level1) Then
@@ -453,9 +442,7 @@ Partial Public Class Form1
                         point1(0) = New Point(CInt(xp1), CInt(yp1))
                         point1(1) = New Point(CInt(xp2), CInt(yp2))
                         point1(2) = New Point(CInt(xp21), CInt(yp21))
-                        Dim points As Point()
-                        points = point1
-                        g.FillPolygon(mybrush1(ncode2), points)
+                        g.FillPolygon(mybrush1(ncode2), point1)
                     End If
                     If nnp2 = 4 Then
 
@@ -464,9 +451,7 @@ Partial Public Class Form1
                         point1(1) = New Point(CInt(xp2), CInt(yp2))
                         point1(2) = New Point(CInt(xp21), CInt(yp21))
                         point1(3) = New Point(CInt(xfirst2), CInt(yfirst2))
-                        Dim points As Point()
-                        points = point1
-                        g.FillPolygon(mybrush1(ncode2), points)
+                        g.FillPolygon(mybrush1(ncode2), point1)
 
                     End If
 
@@ -478,7 +463,7 @@ Partial Public Class Form1
         For n3 = 1 To np
             xp1 = xxgr1(n3)
             yp1 = yygr1(n3)
-            If n3 = stressmaxnode(CInt(stresslabel)) Then
+            If n3 = stressmaxnode(level1) Then
                 g.DrawString("Max", myfont2, Brushes.Black, xp1, yp1)
 
             End If
@@ -486,17 +471,14 @@ Partial Public Class Form1
         Next n3
         ' スケール
         Dim wrec2, hrec2 As Single
-        Dim xrec2, yrec2 As Single
         Dim xp22, yp22 As Single
         Dim xp23, yp23 As Single
         Dim xp24, yp24 As Single
         wrec2 = PictureBox1.Width / 50
         hrec2 = PictureBox1.Height / 2 / 10
 
-        xrec2 = 0.88 * PictureBox1.Width
-        yrec2 = 0.25 * PictureBox1.Height
-        xp1 = xrec2
-        yp1 = yrec2
+        xp1 = 0.88 * PictureBox1.Width
+        yp1 = 0.25 * PictureBox1.Height
         stressmin = stressmaxe
         For k = nlevel To 1 Step -1
             xp22 = xp1 + wrec2
@@ -531,7 +513,7 @@ Partial Public Class Form1
             char1 = "Tau_xy".ToCharArray()
         End If
         g.DrawString(char1, myfont1, Brushes.Black, xp1, yp1 - 0.6 * hrec2)
-        ToolStripStatusLabel1.Text = " ■最大応力 ( " & char1 & " ) = " & Format(stressmax(CInt(stresslabel)), "0.0000e+00") & " ( 節点番号 " & stressmaxnode(CInt(stresslabel)) & " )"
+        ToolStripStatusLabel1.Text = " ■最大応力 ( " & char1 & " ) = " & Format(stressmax(level1), "0.0000e+00") & " ( 節点番号 " & stressmaxnode(level1) & " )"
         For k = 1 To nlevel : mybrush1(k).Dispose() : Next k
 
 

@@ -123,7 +123,6 @@ Partial Public Class Form1
         g = Graphics.FromImage(PictureBox1.Image)
         Dim mypen1 As New Pen(Color.Black, 1.5F)
         g.Clear(Color.White)
-        Dim mypen2 As Pen
         Dim x1, x2, x3, y1, y2, y3, xcenter, ycenter As Single
         For ie = 1 To ne
             inr = ii(ie)
@@ -152,7 +151,6 @@ Partial Public Class Form1
                 g.DrawString(Str(ip), myfont2, Brushes.Black, jx1, jy1)
             Next
         End If
-        mypen2 = New Pen(Color.Red, 1.5F)
         If elmcode = 1 Then
             For ie = 1 To ne
                 inr = ii(ie)
@@ -191,7 +189,7 @@ Partial Public Class Form1
         ToolStripStatusLabel1.Text = "( 総節点数 = " & np & " , " &
                                                     "総要素数 = " & ne & " , " &
                                                         "バンド幅 = " & ibandwidth & " )"
-        mypen1.Dispose() : mypen2.Dispose()
+        mypen1.Dispose()
 
     End Sub
     ''' <summary>
@@ -206,18 +204,8 @@ Partial Public Class Form1
         g = Graphics.FromImage(PictureBox1.Image)
         Dim mypen1 As New Pen(Color.Black, 1.5F)
         g.Clear(Color.White)
-        Dim mypen2 As Pen
-        Dim x1, x2, x3, y1, y2, y3, xcenter, ycenter, jx10, jy10 As Single
+        Dim x1, x2, x3, y1, y2, y3, xcenter, ycenter As Single
         For ie = 1 To ne
-            inr = ii(ie)
-            inm = jj(ie)
-            inl = kk(ie)
-            x1 = xx(inr)
-            y1 = yy(inr)
-            x2 = xx(inm)
-            y2 = yy(inm)
-            x3 = xx(inl)
-            y3 = yy(inl)
             jx1 = xxgr0(ii(ie))
             jy1 = yygr0(ii(ie))
             jx2 = xxgr0(jj(ie))
@@ -235,7 +223,6 @@ Partial Public Class Form1
                 g.DrawString(Str(ip), myfont2, Brushes.Black, jx1, jy1)
             Next
         End If
-        mypen2 = New Pen(Color.Red, 1.5F)
         If elmcode = 1 Then
             For ie = 1 To ne
                 inr = ii(ie)
@@ -249,11 +236,7 @@ Partial Public Class Form1
                 y3 = yygr0(inl)
                 xcenter = (x1 + x2 + x3) / 3
                 ycenter = (y1 + y2 + y3) / 3
-                jx10 = xcenter
-                jy10 = ycenter
-                jx10 = 0.99 * jx10
-                jy10 = jy10
-                g.DrawString(Str(ie), myfont2, Brushes.Red, jx10, jy10)
+                g.DrawString(Str(ie), myfont2, Brushes.Red, 0.99 * xcenter, ycenter)
             Next
         End If
         '  荷重の表示
@@ -274,7 +257,7 @@ Partial Public Class Form1
         ToolStripStatusLabel1.Text = "( 総節点数 = " & np & " , " &
                                                     "総要素数 = " & ne & " , " &
                                                         "バンド幅 = " & ibandwidth & " )"
-        mypen1.Dispose() : mypen2.Dispose()
+        mypen1.Dispose()
     End Sub
     Private Sub 番号非表示ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 要素番号節点番号非表示ToolStripMenuItem.Click
         elmcode = 0

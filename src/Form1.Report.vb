@@ -8,7 +8,6 @@ Partial Public Class Form1
         Dim bb, e1, se1, s2, rxy, phi, cp, sp As Single
         Dim xj, yj, xk, yk, xq, yq As Single
         Dim ss, sxx, sxy, syy As Single
-        Dim dd, ee2, pl1 As Single
         Dim xsi, yeta, zeta, ey, pos, thick As Single
         Dim i, j, k, m, nt, mem, comp As Integer
         Dim s1, spr As Object
@@ -107,7 +106,7 @@ Partial Public Class Form1
         Print(1, vbCrLf)
         Print(1, "             x方向          ｙ方向        せん断         等価 " & vbCrLf)
         Print(1, " 要素番号        σx           σy           τxy          σe", vbCrLf)
-        pi = 3.141593 : dd = 0 : ee2 = 10 ^ 20
+        pi = 3.141593
         For nt = 1 To ne
             i = ii(nt)
             j = jj(nt)
@@ -170,7 +169,6 @@ Partial Public Class Form1
             syy = Math.Sqrt(sxx ^ 2 + sxy ^ 2 - sxx * sxy)
             sigma(nt, 1) = syy : sigma(nt, 2) = xsi : sigma(nt, 3) = yeta : sigma(nt, 4) = zeta
 
-            pl1 = phi * 180.0 / 3.141593
             Print(1, SPC(2), nt, Format(xsi, "0.0000e+0"), Format(yeta, "0.0000e+0"), Format(zeta, "0.0000e+0"), Format(syy, "0.0000e+0"), vbCrLf)
 
         Next nt

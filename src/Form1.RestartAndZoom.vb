@@ -64,7 +64,7 @@ Partial Public Class Form1
                 If yy(in4) < ymin Then ymin = yy(in4)
                 ' Node records must be numbered 1..np in order. Otherwise the run stops.
                 If i <> in4 Then
-                    MessageBox.Show("節点データエラー  節点No= " & CStr(in4))
+                    MessageBox.Show("節点データエラー  節点No= " & in4)
                     Stop
                 End If
             Next
@@ -141,8 +141,6 @@ Partial Public Class Form1
             bmp = New Bitmap(PictureBox1.Width, PictureBox1.Height)
             PictureBox1.Image = bmp
             g = Graphics.FromImage(PictureBox1.Image)
-            Dim myPen1 As New Pen(Color.Black, 1.5)
-            'ペンの幅を太くする
             g.Clear(Color.White)
             xmin = xx(1) : ymin = yy(1) : xmax = xx(1) : ymax = yy(1)
             For i = 2 To np
