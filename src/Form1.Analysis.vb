@@ -191,8 +191,8 @@ Partial Public Class Form1
     '    ↑    ↑    ↑    ↑    ↑    ↑    ↑    ファイル入力
 
     Public Sub deformed()
-        ' a1 and x hold each node's deformed x and y, indexed by node number up to mxnd.
-        Dim a As Single, a1(mxnd) As Single, x(mxnd) As Single
+        ' xxdef and yydef hold each node's deformed x and y, indexed by node number up to mxnd.
+        Dim a As Single, xxdef(mxnd) As Single, yydef(mxnd) As Single
         Dim xx1, xx2, xx3, yy1, yy2, yy3, xxx1, xxx2, xxx3, yyy1, yyy2, yyy3 As Single
         Dim c As Single, a2 As Single, ax As Single
         Dim i, n As Integer, n2 As Integer
@@ -226,17 +226,17 @@ Partial Public Class Form1
         End If
 
         For i = 1 To np
-            a1(i) = 0 : x(i) = 0
+            xxdef(i) = 0 : yydef(i) = 0
         Next i
         For i = 1 To np
-            a1(i) = xx(i) + c * tu(2 * i - 1) : x(i) = yy(i) + c * tu(2 * i)
+            xxdef(i) = xx(i) + c * tu(2 * i - 1) : yydef(i) = yy(i) + c * tu(2 * i)
         Next i
         pen1 = New Pen(Color.Brown, 1.6)
         pen1.DashStyle = Drawing2D.DashStyle.Dot
         For i = 1 To ne
-            xx1 = a1(ii(i)) : yy1 = x(ii(i))
-            xx2 = a1(jj(i)) : yy2 = x(jj(i))
-            xx3 = a1(kk(i)) : yy3 = x(kk(i))
+            xx1 = xxdef(ii(i)) : yy1 = yydef(ii(i))
+            xx2 = xxdef(jj(i)) : yy2 = yydef(jj(i))
+            xx3 = xxdef(kk(i)) : yy3 = yydef(kk(i))
             xxx1 = sx * xx1 + xoff : yyy1 = sy * yy1 + yoff
             xxx2 = sx * xx2 + xoff : yyy2 = sy * yy2 + yoff
             xxx3 = sx * xx3 + xoff : yyy3 = sy * yy3 + yoff
@@ -309,9 +309,9 @@ Partial Public Class Form1
     'END of Alloc
 
     Public Sub fmtk()
-        Dim Dmat(3, 3) As Single, Bmat(3, 6) As Single, Esel(,) As Single
+        Dim Dmat(3, 3) As Single, DBmat(3, 6) As Single, Esel(,) As Single
         Dim emd As Single, enu As Single, it, jt As Integer
-        Dim atb(3, 6) As Single, area, th, ath As Single
+        Dim Bmat(3, 6) As Single, area, th, ath As Single
         Dim em, ss() As Single
         Dim i, j, k, nc, iel As Integer
         Dim x1, y1, x2, y2, x3, y3 As Single
@@ -328,24 +328,24 @@ Partial Public Class Form1
             x3 = xx(nc) : y3 = yy(nc)
             em = mm(iel)
             emd = ee(em) : enu = pp(em) : th = hh(em)
-            ' area is twice the signed triangle area, so atb holds the B matrix with its 1/(2A)
-            ' factor. Esel is quadratic in atb and ath uses the absolute value, so either node
+            ' area is twice the signed triangle area, so Bmat holds the B matrix with its 1/(2A)
+            ' factor. Esel is quadratic in Bmat and ath uses the absolute value, so either node
             ' order gives the same stiffness.
             area = (x2 - x1) * (y3 - y1) - (y2 - y1) * (x3 - x1)
             ath = Math.Abs(area) / 2.0
             ' Thickness 0 means plane strain per unit thickness.
             If th <> 0 Then ath = ath * th
-            atb(1, 1) = (y2 - y3) / area
-            atb(1, 3) = (y3 - y1) / area
-            atb(1, 5) = (y1 - y2) / area
-            atb(2, 2) = (x3 - x2) / area
-            atb(2, 4) = (x1 - x3) / area
-            atb(2, 6) = (x2 - x1) / area
+            Bmat(1, 1) = (y2 - y3) / area
+            Bmat(1, 3) = (y3 - y1) / area
+            Bmat(1, 5) = (y1 - y2) / area
+            Bmat(2, 2) = (x3 - x2) / area
+            Bmat(2, 4) = (x1 - x3) / area
+            Bmat(2, 6) = (x2 - x1) / area
             ' Shear strain row: the x column takes the y derivative and the y column the x
             ' derivative.
             For k = 1 To 5 Step 2
-                atb(3, k) = atb(2, k + 1)
-                atb(3, k + 1) = atb(1, k)
+                Bmat(3, k) = Bmat(2, k + 1)
+                Bmat(3, k + 1) = Bmat(1, k)
             Next k
             ' Plane stress. Example: emd=210000, enu=0.3 give Dmat(1,1)=230769, Dmat(1,2)=69231,
             ' Dmat(3,3)=80769.
@@ -363,10 +363,10 @@ Partial Public Class Form1
                 Dmat(3, 3) = 0.5 * emd / (1.0 + enu)
             End If
 
-            ' Bmat = D B, then Esel = B transposed D B, times area times thickness. Entries of
-            ' Dmat and atb never set stay zero.
-            Call mult(Dmat, atb, Bmat, 3, 3, 6)
-            Call wult(atb, Bmat, Esel, 6, 3, 6)
+            ' DBmat = D B, then Esel = B transposed D B, times area times thickness. Entries of
+            ' Dmat and Bmat never set stay zero.
+            Call mult(Dmat, Bmat, DBmat, 3, 3, 6)
+            Call wult(Bmat, DBmat, Esel, 6, 3, 6)
             Call sult(ath, Esel, 6)
             ss(1) = 2 * i - 1 : ss(2) = 2 * i
             ss(3) = 2 * j - 1 : ss(4) = 2 * j

@@ -8,7 +8,7 @@ Partial Public Class Form1
 
     Public Sub numbersearch(ByVal x, ByVal y, ByVal w, ByVal h)
 
-        Dim ii As Integer
+        Dim i As Integer
         bmp = New Bitmap(PictureBox1.Width, PictureBox1.Height)
 
         PictureBox1.Image = bmp
@@ -18,33 +18,33 @@ Partial Public Class Form1
 
         Dim xi, yj As Single
 
-        For ii = 1 To nf
-            xi = xxgr0(ff(ii))
-            yj = yygr0(ff(ii))
-            Call drawloadvec(xi, yj, tf1(2 * ff(ii) - 1), tf1(2 * ff(ii)))
-        Next ii
+        For i = 1 To nf
+            xi = xxgr0(ff(i))
+            yj = yygr0(ff(i))
+            Call drawloadvec(xi, yj, tf1(2 * ff(i) - 1), tf1(2 * ff(i)))
+        Next i
 
-        For ii = 1 To nb
-            xi = xxgr0(ib(ii))
-            yj = yygr0(ib(ii))
+        For i = 1 To nb
+            xi = xxgr0(ib(i))
+            yj = yygr0(ib(i))
             Dim ifx1, ifx2 As Integer
 
-            ifx1 = ifix(2 * ib(ii) - 1)
-            ifx2 = ifix(2 * ib(ii))
+            ifx1 = ifix(2 * ib(i) - 1)
+            ifx2 = ifix(2 * ib(i))
             Call drawfixmark(xi, yj, ifx1, ifx2)
-        Next ii
+        Next i
 
 
         Dim x1, y1, x2, y2 As Single
-        Dim ii0 As Integer
+        Dim n As Integer
         x1 = x
         y1 = y
         x2 = x + w
         y2 = y + h
 
-        For ii0 = 1 To np
-            xi = xxgr0(ii0)
-            yj = yygr0(ii0)
+        For n = 1 To np
+            xi = xxgr0(n)
+            yj = yygr0(n)
             If xi > x1 And xi < x2 And yj > y1 And yj < y2 Then
                 ' Nodes strictly inside the box are picked; a node lying exactly on an edge is
                 ' not. The new entry is appended after the marks above were drawn.
@@ -53,39 +53,39 @@ Partial Public Class Form1
                     ' Picking the same node again appends a second entry to ib and raises nb
                     ' again. If neither uflag nor vflag is 1, nb still grows but ifix is left as
                     ' it was.
-                    ib(nb) = ii0
+                    ib(nb) = n
 
                     If uflag = 1 And vflag = 1 Then
                         ' Degree-of-freedom index 2*n-1 is the x direction of node n and 2*n is
                         ' the y direction, both in ifix and in tf1.
                         ifix(2 * ib(nb) - 1) = 1
-                        uu(ii0) = ux
+                        uu(n) = ux
                         ifix(2 * ib(nb)) = 1
-                        vv(ii0) = vy
-                        bccode(ii0) = 1
+                        vv(n) = vy
+                        bccode(n) = 1
                     ElseIf uflag = 1 And vflag = 0 Then
                         ifix(2 * ib(nb) - 1) = 1
-                        uu(ii0) = ux
+                        uu(n) = ux
                         ifix(2 * ib(nb)) = 0
-                        vv(ii0) = 0
-                        bccode(ii0) = 1
+                        vv(n) = 0
+                        bccode(n) = 1
                     ElseIf uflag = 0 And vflag = 1 Then
 
                         ifix(2 * ib(nb) - 1) = 0
-                        uu(ii0) = 0
+                        uu(n) = 0
                         ifix(2 * ib(nb)) = 1
-                        vv(ii0) = vy
-                        bccode(ii0) = 1
+                        vv(n) = vy
+                        bccode(n) = 1
                     End If
 
                 ElseIf loadflag = 1 Then
                         ' As with supports, a node picked twice is listed twice in ff. Its tf1
                         ' pair is overwritten with the latest fx and fy.
                         nf = nf + 1
-                        ff(nf) = ii0
+                        ff(nf) = n
                         tf1(2 * ff(nf) - 1) = fx
                         tf1(2 * ff(nf)) = fy
-                        ldcode(ii0) = 1
+                        ldcode(n) = 1
                 End If
             End If
         Next
@@ -271,14 +271,14 @@ Partial Public Class Form1
         elmcode = 0
         nodecode = 0
 
-        Dim ii As Integer
-        For ii = 1 To np
-            xxgr0(ii) = xxgr00(ii)
-            yygr0(ii) = yygr00(ii)
-            xxgr1(ii) = xxgr00(ii)
-            yygr1(ii) = yygr00(ii)
+        Dim i As Integer
+        For i = 1 To np
+            xxgr0(i) = xxgr00(i)
+            yygr0(i) = yygr00(i)
+            xxgr1(i) = xxgr00(i)
+            yygr1(i) = yygr00(i)
 
-        Next ii
+        Next i
 
         draw1()
         contourflag = 0
@@ -295,14 +295,14 @@ Partial Public Class Form1
         nodecode = 1
 
 
-        Dim ii As Integer
-        For ii = 1 To np
-            xxgr0(ii) = xxgr00(ii)
-            yygr0(ii) = yygr00(ii)
-            xxgr1(ii) = xxgr00(ii)
-            yygr1(ii) = yygr00(ii)
+        Dim i As Integer
+        For i = 1 To np
+            xxgr0(i) = xxgr00(i)
+            yygr0(i) = yygr00(i)
+            xxgr1(i) = xxgr00(i)
+            yygr1(i) = yygr00(i)
 
-        Next ii
+        Next i
 
         draw1()
         contourflag = 0

@@ -18,12 +18,12 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub contourmap(ByVal stresslabel)
         Dim nlevel, p(256), i, j, k, n1, n2, n3, level1, level2 As Integer
-        Dim stressmin, dstress, stresstmp As Single
+        Dim scalevalue, dstress, stresstmp As Single
         Dim x2(3, 5), t2 As Single
         Dim mybrush1(256) As System.Drawing.Brush
         Dim dxm2, dym2, xfirst2, yfirst2, xp2, yp2, xp1, yp1, xp21, yp21 As Single
         Dim nnp2, ncode2 As Integer
-        Dim char1(10) As Char
+        Dim stressname(10) As Char
 
 
         nlevel = 10
@@ -226,7 +226,7 @@ Partial Public Class Form1
         yp1 = 0.25 * PictureBox1.Height
         ' Labels run from stressmaxe at the top (red) downward. nlevel / 10 is 1, so each step
         ' subtracts one dstress.
-        stressmin = stressmaxe
+        scalevalue = stressmaxe
         For k = nlevel To 1 Step -1
             xp22 = xp1 + wrec2
             yp22 = yp1
@@ -241,30 +241,30 @@ Partial Public Class Form1
             rp(2) = New Point(CInt(xp23), CInt(yp23))
             rp(3) = New Point(CInt(xp24), CInt(yp24))
             g.FillPolygon(mybrush1(k), rp)
-            g.DrawString(Format(stressmin, "0.000e+00"), myfont2, Brushes.Black, xp22, 0.98 * yp1)
+            g.DrawString(Format(scalevalue, "0.000e+00"), myfont2, Brushes.Black, xp22, 0.98 * yp1)
             yp1 = yp1 + hrec2
-            stressmin = stressmin - nlevel / 10 * dstress
+            scalevalue = scalevalue - nlevel / 10 * dstress
         Next k
         ' After ten steps this is stressmaxe - 10 * dstress, which equals stressmine. It is
         ' printed under the last box.
-        g.DrawString(Format(stressmin, "0.000e+00"), myfont2, Brushes.Black, xp22, 0.98 * yp1)
+        g.DrawString(Format(scalevalue, "0.000e+00"), myfont2, Brushes.Black, xp22, 0.98 * yp1)
         yp1 = yp1 + 2.0 * hrec2
         ' stresslabel picks the name shown beside the scale and in the status bar. The same value
         ' indexes stressmax and stressmaxnode.
         If stresslabel = 1 Then
-            char1 = "Mises".ToCharArray()
+            stressname = "Mises".ToCharArray()
         End If
         If stresslabel = 2 Then
-            char1 = "Sigma_x".ToCharArray()
+            stressname = "Sigma_x".ToCharArray()
         End If
         If stresslabel = 3 Then
-            char1 = "Sigma_y".ToCharArray()
+            stressname = "Sigma_y".ToCharArray()
         End If
         If stresslabel = 4 Then
-            char1 = "Tau_xy".ToCharArray()
+            stressname = "Tau_xy".ToCharArray()
         End If
-        g.DrawString(char1, myfont1, Brushes.Black, xp1, yp1 - 0.6 * hrec2)
-        ToolStripStatusLabel1.Text = " ■最大応力 ( " & char1 & " ) = " & Format(stressmax(level1), "0.0000e+00") & " ( 節点番号 " & stressmaxnode(level1) & " )"
+        g.DrawString(stressname, myfont1, Brushes.Black, xp1, yp1 - 0.6 * hrec2)
+        ToolStripStatusLabel1.Text = " ■最大応力 ( " & stressname & " ) = " & Format(stressmax(level1), "0.0000e+00") & " ( 節点番号 " & stressmaxnode(level1) & " )"
         For k = 1 To nlevel : mybrush1(k).Dispose() : Next k
 
 
@@ -282,12 +282,12 @@ Partial Public Class Form1
         ' Uses the same banding as contourmap, but positions come from xxgr1 and yygr1, which are
         ' used directly as picture coordinates with no scaling.
         Dim nlevel, p(256), i, j, k, n1, n2, n3, level1, level2 As Integer
-        Dim stressmin, dstress, stresstmp As Single
+        Dim scalevalue, dstress, stresstmp As Single
         Dim x2(3, 5), t2 As Single
         Dim mybrush1(256) As System.Drawing.Brush
         Dim dxm2, dym2, xfirst2, yfirst2, xp2, yp2, xp1, yp1, xp21, yp21 As Single
         Dim nnp2, ncode2 As Integer
-        Dim char1(10) As Char
+        Dim stressname(10) As Char
 
 
         nlevel = 10
@@ -479,7 +479,7 @@ Partial Public Class Form1
 
         xp1 = 0.88 * PictureBox1.Width
         yp1 = 0.25 * PictureBox1.Height
-        stressmin = stressmaxe
+        scalevalue = stressmaxe
         For k = nlevel To 1 Step -1
             xp22 = xp1 + wrec2
             yp22 = yp1
@@ -494,26 +494,26 @@ Partial Public Class Form1
             rp(2) = New Point(CInt(xp23), CInt(yp23))
             rp(3) = New Point(CInt(xp24), CInt(yp24))
             g.FillPolygon(mybrush1(k), rp)
-            g.DrawString(Format(stressmin, "0.000e+00"), myfont2, Brushes.Black, xp22, 0.98 * yp1)
+            g.DrawString(Format(scalevalue, "0.000e+00"), myfont2, Brushes.Black, xp22, 0.98 * yp1)
             yp1 = yp1 + hrec2
-            stressmin = stressmin - nlevel / 10 * dstress
+            scalevalue = scalevalue - nlevel / 10 * dstress
         Next k
-        g.DrawString(Format(stressmin, "0.000e+00"), myfont2, Brushes.Black, xp22, 0.98 * yp1)
+        g.DrawString(Format(scalevalue, "0.000e+00"), myfont2, Brushes.Black, xp22, 0.98 * yp1)
         yp1 = yp1 + 2.0 * hrec2
         If stresslabel = 1 Then
-            char1 = "Mises".ToCharArray()
+            stressname = "Mises".ToCharArray()
         End If
         If stresslabel = 2 Then
-            char1 = "Sigma_x".ToCharArray()
+            stressname = "Sigma_x".ToCharArray()
         End If
         If stresslabel = 3 Then
-            char1 = "Sigma_y".ToCharArray()
+            stressname = "Sigma_y".ToCharArray()
         End If
         If stresslabel = 4 Then
-            char1 = "Tau_xy".ToCharArray()
+            stressname = "Tau_xy".ToCharArray()
         End If
-        g.DrawString(char1, myfont1, Brushes.Black, xp1, yp1 - 0.6 * hrec2)
-        ToolStripStatusLabel1.Text = " ■最大応力 ( " & char1 & " ) = " & Format(stressmax(level1), "0.0000e+00") & " ( 節点番号 " & stressmaxnode(level1) & " )"
+        g.DrawString(stressname, myfont1, Brushes.Black, xp1, yp1 - 0.6 * hrec2)
+        ToolStripStatusLabel1.Text = " ■最大応力 ( " & stressname & " ) = " & Format(stressmax(level1), "0.0000e+00") & " ( 節点番号 " & stressmaxnode(level1) & " )"
         For k = 1 To nlevel : mybrush1(k).Dispose() : Next k
 
 

@@ -3,12 +3,12 @@ Partial Public Class Form1
 
     Sub output1()
 
-        Dim dmat(3, 6), d(3, 3), db(3, 6), bdb(6, 6) As Single
-        Dim sssss(6), strain(3) As Single
+        Dim bmat(3, 6), d(3, 3), db(3, 6), bdb(6, 6) As Single
+        Dim eldisp(6), elstress(3) As Single
         Dim bb, e1, se1, s2, rxy, phi, cp, sp As Single
         Dim xj, yj, xk, yk, xq, yq As Single
-        Dim ss, sxx, sxy, syy As Single
-        Dim xsi, yeta, zeta, ey, pos, thick As Single
+        Dim ss, sig1, sig2, mises As Single
+        Dim sigx, sigy, sigxy, ey, pos, thick As Single
         Dim i, j, k, m, nt, mem, comp As Integer
         Dim s1, spr As Object
         Dim pi As Single
@@ -111,9 +111,9 @@ Partial Public Class Form1
             i = ii(nt)
             j = jj(nt)
             k = kk(nt)
-            sssss(1) = tu(2 * i - 1) : sssss(2) = tu(2 * i)
-            sssss(3) = tu(2 * j - 1) : sssss(4) = tu(2 * j)
-            sssss(5) = tu(2 * k - 1) : sssss(6) = tu(2 * k)
+            eldisp(1) = tu(2 * i - 1) : eldisp(2) = tu(2 * i)
+            eldisp(3) = tu(2 * j - 1) : eldisp(4) = tu(2 * j)
+            eldisp(5) = tu(2 * k - 1) : eldisp(6) = tu(2 * k)
 
             xj = xx(i) : yj = yy(i) : xk = xx(j) : yk = yy(j) : xq = xx(k) : yq = yy(k)
             mem = mm(nt) : ey = ee(mem) : pos = pp(mem) : thick = hh(mem)
@@ -126,14 +126,14 @@ Partial Public Class Form1
             End If
             ' Strain-displacement rows in εx, εy, γxy order; each entry is a shape-function
             ' derivative over the signed doubled area.
-            dmat(1, 1) = (yk - yq) / bb : dmat(1, 3) = (yq - yj) / bb
-            dmat(1, 5) = (yj - yk) / bb : dmat(2, 2) = (xq - xk) / bb
-            dmat(2, 4) = (xj - xq) / bb : dmat(2, 6) = (xk - xj) / bb
+            bmat(1, 1) = (yk - yq) / bb : bmat(1, 3) = (yq - yj) / bb
+            bmat(1, 5) = (yj - yk) / bb : bmat(2, 2) = (xq - xk) / bb
+            bmat(2, 4) = (xj - xq) / bb : bmat(2, 6) = (xk - xj) / bb
             ' The shear row takes the v-column y-derivatives into the u columns and the u-column
             ' x-derivatives into the v columns, since γxy = ∂u/∂y + ∂v/∂x.
             For m = 1 To 5 Step 2
-                dmat(3, m) = dmat(2, m + 1)
-                dmat(3, m + 1) = dmat(1, m)
+                bmat(3, m) = bmat(2, m + 1)
+                bmat(3, m + 1) = bmat(1, m)
             Next m
             ' Nonzero thickness selects plane stress; zero thickness selects plane strain, which
             ' needs Poisson's ratio below 0.5 to avoid dividing by zero.
@@ -145,31 +145,31 @@ Partial Public Class Form1
             End If
             d(1, 1) = e1 : d(1, 2) = se1 : d(2, 1) = se1
             d(2, 2) = e1 : d(3, 3) = s2
-            mult(d, dmat, db, 3, 3, 6)
-            wult(dmat, db, bdb, 6, 3, 6)
+            mult(d, bmat, db, 3, 3, 6)
+            wult(bmat, db, bdb, 6, 3, 6)
             sult(ss, bdb, 6)
-            vult(db, sssss, strain, 3, 6)
-            xsi = strain(1) : yeta = strain(2) : zeta = strain(3)
+            vult(db, eldisp, elstress, 3, 6)
+            sigx = elstress(1) : sigy = elstress(2) : sigxy = elstress(3)
             ' Equal normal values would make the atan argument blow up, so the principal angle is
             ' set to 45° instead; on Single values this acts as an equality test.
-            If Math.Abs(xsi - yeta) < 1.0E-30 Then
+            If Math.Abs(sigx - sigy) < 1.0E-30 Then
                 phi = pi / 4
             Else
-                rxy = 2.0 * zeta / (xsi - yeta)
+                rxy = 2.0 * sigxy / (sigx - sigy)
                 phi = 0.5 * Math.Atan(rxy)
             End If
             sp = Math.Sin(phi) : cp = Math.Cos(phi)
 
             ' Normal values rotated by phi, giving the two principal values.
-            sxx = cp * cp * xsi + 2.0 * cp * sp * zeta + sp * sp * yeta
-            sxy = sp * sp * xsi - 2.0 * cp * sp * zeta + cp * cp * yeta
+            sig1 = cp * cp * sigx + 2.0 * cp * sp * sigxy + sp * sp * sigy
+            sig2 = sp * sp * sigx - 2.0 * cp * sp * sigxy + cp * cp * sigy
 
             ' Equivalent (Mises) stress from the two in-plane principal values, sqrt(s1² + s2² −
             ' s1·s2); for example s1 = 100 and s2 = −100 give about 173.2.
-            syy = Math.Sqrt(sxx ^ 2 + sxy ^ 2 - sxx * sxy)
-            sigma(nt, 1) = syy : sigma(nt, 2) = xsi : sigma(nt, 3) = yeta : sigma(nt, 4) = zeta
+            mises = Math.Sqrt(sig1 ^ 2 + sig2 ^ 2 - sig1 * sig2)
+            sigma(nt, 1) = mises : sigma(nt, 2) = sigx : sigma(nt, 3) = sigy : sigma(nt, 4) = sigxy
 
-            Print(1, SPC(2), nt, Format(xsi, "0.0000e+0"), Format(yeta, "0.0000e+0"), Format(zeta, "0.0000e+0"), Format(syy, "0.0000e+0"), vbCrLf)
+            Print(1, SPC(2), nt, Format(sigx, "0.0000e+0"), Format(sigy, "0.0000e+0"), Format(sigxy, "0.0000e+0"), Format(mises, "0.0000e+0"), vbCrLf)
 
         Next nt
 
