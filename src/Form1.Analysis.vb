@@ -249,7 +249,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub ToolStripMenuItem6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem6.Click
+    Private Sub ヤング率ほかToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ヤング率ほかToolStripMenuItem.Click
         Dim Form4 As New Form4
         Form4.ShowDialog()
     End Sub

@@ -186,7 +186,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub ToolStripMenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem3.Click
+    Private Sub 保存ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 保存ToolStripMenuItem.Click
         Dim result As DialogResult
 
         ' The layout below matches fileout: a header of np, nm, ne, nb and nf, then nodes,
@@ -315,7 +315,7 @@ Partial Public Class Form1
         Clipboard.SetData(DataFormats.Bitmap, PictureBox1.Image)
     End Sub
 
-    Private Sub ToolStripMenuItem4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem4.Click
+    Private Sub リメッシュToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles リメッシュToolStripMenuItem.Click
         Dim myForm As New Form5
         ' loadflag is cleared before the dialog, so later box picks do not add loads until it is
         ' set again.
@@ -348,10 +348,10 @@ Partial Public Class Form1
         ' femtemp is written before femanal runs in the same handler.
         Call fileout()
         Call femanal()
-        ' After a run, stress display is enabled and both mesh menus are disabled.
-        ToolStripMenuItem5.Enabled = False
+        ' After a run, 結果表示 is enabled, and FEM解析 and 番号最適化 are disabled.
+        FEM解析ToolStripMenuItem.Enabled = False
         応力表示SToolStripMenuItem.Enabled = True
-        メッシュ作成ToolStripMenuItem.Enabled = False
+        番号最適化ToolStripMenuItem.Enabled = False
     End Sub
 
     Public Sub fileout()

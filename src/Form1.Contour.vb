@@ -569,7 +569,7 @@ Partial Public Class Form1
         Cursor = Cursors.Default
     End Sub
 
-    Private Sub メッシュ作成ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles メッシュ作成ToolStripMenuItem.Click
+    Private Sub 番号最適化ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 番号最適化ToolStripMenuItem.Click
 
     End Sub
 
@@ -590,12 +590,12 @@ Partial Public Class Form1
 
     Private Sub リスタートToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles リスタートToolStripMenuItem.Click
         ' Reads the input and runs the analysis again before the stress display and view menus are
-        ' enabled. Mesh creation and ToolStripMenuItem5 are disabled afterwards.
+        ' enabled. 番号最適化 and FEM解析 are disabled afterwards.
         femdatainput()
         femanal()
-        ToolStripMenuItem5.Enabled = False
+        FEM解析ToolStripMenuItem.Enabled = False
         応力表示SToolStripMenuItem.Enabled = True
-        メッシュ作成ToolStripMenuItem.Enabled = False
+        番号最適化ToolStripMenuItem.Enabled = False
         表示VToolStripMenuItem.Enabled = True
 
 

@@ -13,21 +13,21 @@ Partial Class Form1
         Me.ファイルToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.読み込みToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolStripSeparator2 = New System.Windows.Forms.ToolStripSeparator
-        Me.ToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem
-        Me.ToolStripMenuItem2 = New System.Windows.Forms.ToolStripMenuItem
+        Me.メッシュ生成番号非表示ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.メッシュ生成番号表示ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolStripSeparator4 = New System.Windows.Forms.ToolStripSeparator
-        Me.ToolStripMenuItem4 = New System.Windows.Forms.ToolStripMenuItem
+        Me.リメッシュToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolStripSeparator1 = New System.Windows.Forms.ToolStripSeparator
-        Me.ToolStripMenuItem3 = New System.Windows.Forms.ToolStripMenuItem
+        Me.保存ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.終了XToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
-        Me.メッシュ作成ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
-        Me.メッシュ生成ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.番号最適化ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.RENUMBERToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.要素番号節点番号非表示ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.要素番号節点番号表示ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.境界条件ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.荷重条件ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.変位拘束設定ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
-        Me.ToolStripMenuItem6 = New System.Windows.Forms.ToolStripMenuItem
+        Me.ヤング率ほかToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolStripSeparator3 = New System.Windows.Forms.ToolStripSeparator
         Me.リセットToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.表示VToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
@@ -35,7 +35,7 @@ Partial Class Form1
         Me.番号なしToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.番号ありToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.コピーToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
-        Me.ToolStripMenuItem5 = New System.Windows.Forms.ToolStripMenuItem
+        Me.FEM解析ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.実行ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolStripSeparator7 = New System.Windows.Forms.ToolStripSeparator
         Me.リスタートToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
@@ -83,7 +83,7 @@ Partial Class Form1
         'MenuStrip1
         '
         Me.MenuStrip1.BackColor = System.Drawing.Color.WhiteSmoke
-        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ファイルToolStripMenuItem, Me.メッシュ作成ToolStripMenuItem, Me.境界条件ToolStripMenuItem, Me.表示VToolStripMenuItem, Me.ToolStripMenuItem5, Me.応力表示SToolStripMenuItem, Me.HelpToolStripMenuItem})
+        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ファイルToolStripMenuItem, Me.番号最適化ToolStripMenuItem, Me.境界条件ToolStripMenuItem, Me.表示VToolStripMenuItem, Me.FEM解析ToolStripMenuItem, Me.応力表示SToolStripMenuItem, Me.HelpToolStripMenuItem})
         Me.MenuStrip1.Location = New System.Drawing.Point(0, 0)
         Me.MenuStrip1.Name = "MenuStrip1"
         Me.MenuStrip1.Size = New System.Drawing.Size(880, 24)
@@ -92,7 +92,7 @@ Partial Class Form1
         '
         'ファイルToolStripMenuItem
         '
-        Me.ファイルToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.読み込みToolStripMenuItem, Me.ToolStripSeparator2, Me.ToolStripMenuItem1, Me.ToolStripMenuItem2, Me.ToolStripSeparator4, Me.ToolStripMenuItem4, Me.ToolStripSeparator1, Me.ToolStripMenuItem3, Me.終了XToolStripMenuItem})
+        Me.ファイルToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.読み込みToolStripMenuItem, Me.ToolStripSeparator2, Me.メッシュ生成番号非表示ToolStripMenuItem, Me.メッシュ生成番号表示ToolStripMenuItem, Me.ToolStripSeparator4, Me.リメッシュToolStripMenuItem, Me.ToolStripSeparator1, Me.保存ToolStripMenuItem, Me.終了XToolStripMenuItem})
         Me.ファイルToolStripMenuItem.Font = New System.Drawing.Font("MS UI Gothic", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
         Me.ファイルToolStripMenuItem.Name = "ファイルToolStripMenuItem"
         Me.ファイルToolStripMenuItem.ShortcutKeys = CType((System.Windows.Forms.Keys.Alt Or System.Windows.Forms.Keys.F), System.Windows.Forms.Keys)
@@ -110,39 +110,39 @@ Partial Class Form1
         Me.ToolStripSeparator2.Name = "ToolStripSeparator2"
         Me.ToolStripSeparator2.Size = New System.Drawing.Size(225, 6)
         '
-        'ToolStripMenuItem1
+        'メッシュ生成番号非表示ToolStripMenuItem
         '
-        Me.ToolStripMenuItem1.Name = "ToolStripMenuItem1"
-        Me.ToolStripMenuItem1.Size = New System.Drawing.Size(228, 22)
-        Me.ToolStripMenuItem1.Text = "メッシュ生成-番号非表示"
+        Me.メッシュ生成番号非表示ToolStripMenuItem.Name = "メッシュ生成番号非表示ToolStripMenuItem"
+        Me.メッシュ生成番号非表示ToolStripMenuItem.Size = New System.Drawing.Size(228, 22)
+        Me.メッシュ生成番号非表示ToolStripMenuItem.Text = "メッシュ生成-番号非表示"
         '
-        'ToolStripMenuItem2
+        'メッシュ生成番号表示ToolStripMenuItem
         '
-        Me.ToolStripMenuItem2.Name = "ToolStripMenuItem2"
-        Me.ToolStripMenuItem2.Size = New System.Drawing.Size(228, 22)
-        Me.ToolStripMenuItem2.Text = "メッシュ生成-番号表示"
+        Me.メッシュ生成番号表示ToolStripMenuItem.Name = "メッシュ生成番号表示ToolStripMenuItem"
+        Me.メッシュ生成番号表示ToolStripMenuItem.Size = New System.Drawing.Size(228, 22)
+        Me.メッシュ生成番号表示ToolStripMenuItem.Text = "メッシュ生成-番号表示"
         '
         'ToolStripSeparator4
         '
         Me.ToolStripSeparator4.Name = "ToolStripSeparator4"
         Me.ToolStripSeparator4.Size = New System.Drawing.Size(225, 6)
         '
-        'ToolStripMenuItem4
+        'リメッシュToolStripMenuItem
         '
-        Me.ToolStripMenuItem4.Name = "ToolStripMenuItem4"
-        Me.ToolStripMenuItem4.Size = New System.Drawing.Size(228, 22)
-        Me.ToolStripMenuItem4.Text = "リメッシュ(&R)"
+        Me.リメッシュToolStripMenuItem.Name = "リメッシュToolStripMenuItem"
+        Me.リメッシュToolStripMenuItem.Size = New System.Drawing.Size(228, 22)
+        Me.リメッシュToolStripMenuItem.Text = "リメッシュ(&R)"
         '
         'ToolStripSeparator1
         '
         Me.ToolStripSeparator1.Name = "ToolStripSeparator1"
         Me.ToolStripSeparator1.Size = New System.Drawing.Size(225, 6)
         '
-        'ToolStripMenuItem3
+        '保存ToolStripMenuItem
         '
-        Me.ToolStripMenuItem3.Name = "ToolStripMenuItem3"
-        Me.ToolStripMenuItem3.Size = New System.Drawing.Size(228, 22)
-        Me.ToolStripMenuItem3.Text = "保存(&S)"
+        Me.保存ToolStripMenuItem.Name = "保存ToolStripMenuItem"
+        Me.保存ToolStripMenuItem.Size = New System.Drawing.Size(228, 22)
+        Me.保存ToolStripMenuItem.Text = "保存(&S)"
         '
         '終了XToolStripMenuItem
         '
@@ -150,20 +150,20 @@ Partial Class Form1
         Me.終了XToolStripMenuItem.Size = New System.Drawing.Size(228, 22)
         Me.終了XToolStripMenuItem.Text = "終了(&X)"
         '
-        'メッシュ作成ToolStripMenuItem
+        '番号最適化ToolStripMenuItem
         '
-        Me.メッシュ作成ToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.メッシュ生成ToolStripMenuItem})
-        Me.メッシュ作成ToolStripMenuItem.Font = New System.Drawing.Font("MS UI Gothic", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.メッシュ作成ToolStripMenuItem.Name = "メッシュ作成ToolStripMenuItem"
-        Me.メッシュ作成ToolStripMenuItem.Size = New System.Drawing.Size(115, 20)
-        Me.メッシュ作成ToolStripMenuItem.Text = "番号最適化(&O)"
+        Me.番号最適化ToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.RENUMBERToolStripMenuItem})
+        Me.番号最適化ToolStripMenuItem.Font = New System.Drawing.Font("MS UI Gothic", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.番号最適化ToolStripMenuItem.Name = "番号最適化ToolStripMenuItem"
+        Me.番号最適化ToolStripMenuItem.Size = New System.Drawing.Size(115, 20)
+        Me.番号最適化ToolStripMenuItem.Text = "番号最適化(&O)"
         '
-        'メッシュ生成ToolStripMenuItem
+        'RENUMBERToolStripMenuItem
         '
-        Me.メッシュ生成ToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.要素番号節点番号非表示ToolStripMenuItem, Me.要素番号節点番号表示ToolStripMenuItem})
-        Me.メッシュ生成ToolStripMenuItem.Name = "メッシュ生成ToolStripMenuItem"
-        Me.メッシュ生成ToolStripMenuItem.Size = New System.Drawing.Size(149, 22)
-        Me.メッシュ生成ToolStripMenuItem.Text = "RENUMBER"
+        Me.RENUMBERToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.要素番号節点番号非表示ToolStripMenuItem, Me.要素番号節点番号表示ToolStripMenuItem})
+        Me.RENUMBERToolStripMenuItem.Name = "RENUMBERToolStripMenuItem"
+        Me.RENUMBERToolStripMenuItem.Size = New System.Drawing.Size(149, 22)
+        Me.RENUMBERToolStripMenuItem.Text = "RENUMBER"
         '
         '要素番号節点番号非表示ToolStripMenuItem
         '
@@ -179,7 +179,7 @@ Partial Class Form1
         '
         '境界条件ToolStripMenuItem
         '
-        Me.境界条件ToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.荷重条件ToolStripMenuItem, Me.変位拘束設定ToolStripMenuItem, Me.ToolStripMenuItem6, Me.ToolStripSeparator3, Me.リセットToolStripMenuItem})
+        Me.境界条件ToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.荷重条件ToolStripMenuItem, Me.変位拘束設定ToolStripMenuItem, Me.ヤング率ほかToolStripMenuItem, Me.ToolStripSeparator3, Me.リセットToolStripMenuItem})
         Me.境界条件ToolStripMenuItem.Font = New System.Drawing.Font("MS UI Gothic", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
         Me.境界条件ToolStripMenuItem.Name = "境界条件ToolStripMenuItem"
         Me.境界条件ToolStripMenuItem.Size = New System.Drawing.Size(99, 20)
@@ -197,11 +197,11 @@ Partial Class Form1
         Me.変位拘束設定ToolStripMenuItem.Size = New System.Drawing.Size(220, 22)
         Me.変位拘束設定ToolStripMenuItem.Text = "変位拘束設定"
         '
-        'ToolStripMenuItem6
+        'ヤング率ほかToolStripMenuItem
         '
-        Me.ToolStripMenuItem6.Name = "ToolStripMenuItem6"
-        Me.ToolStripMenuItem6.Size = New System.Drawing.Size(220, 22)
-        Me.ToolStripMenuItem6.Text = "ヤング率ほか"
+        Me.ヤング率ほかToolStripMenuItem.Name = "ヤング率ほかToolStripMenuItem"
+        Me.ヤング率ほかToolStripMenuItem.Size = New System.Drawing.Size(220, 22)
+        Me.ヤング率ほかToolStripMenuItem.Text = "ヤング率ほか"
         '
         'ToolStripSeparator3
         '
@@ -247,13 +247,13 @@ Partial Class Form1
         Me.コピーToolStripMenuItem.Size = New System.Drawing.Size(138, 22)
         Me.コピーToolStripMenuItem.Text = "コピー(&C)"
         '
-        'ToolStripMenuItem5
+        'FEM解析ToolStripMenuItem
         '
-        Me.ToolStripMenuItem5.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.実行ToolStripMenuItem, Me.ToolStripSeparator7, Me.リスタートToolStripMenuItem})
-        Me.ToolStripMenuItem5.Font = New System.Drawing.Font("MS UI Gothic", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.ToolStripMenuItem5.Name = "ToolStripMenuItem5"
-        Me.ToolStripMenuItem5.Size = New System.Drawing.Size(94, 20)
-        Me.ToolStripMenuItem5.Text = "FEM解析(&F)"
+        Me.FEM解析ToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.実行ToolStripMenuItem, Me.ToolStripSeparator7, Me.リスタートToolStripMenuItem})
+        Me.FEM解析ToolStripMenuItem.Font = New System.Drawing.Font("MS UI Gothic", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.FEM解析ToolStripMenuItem.Name = "FEM解析ToolStripMenuItem"
+        Me.FEM解析ToolStripMenuItem.Size = New System.Drawing.Size(94, 20)
+        Me.FEM解析ToolStripMenuItem.Text = "FEM解析(&F)"
         '
         '実行ToolStripMenuItem
         '

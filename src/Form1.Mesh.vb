@@ -9,11 +9,11 @@ Partial Public Class Form1
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim strTextBuf As String
-        ToolStripMenuItem3.Enabled = False
-        ToolStripMenuItem4.Enabled = False
+        保存ToolStripMenuItem.Enabled = False
+        リメッシュToolStripMenuItem.Enabled = False
         実行ToolStripMenuItem.Enabled = False
         リスタートToolStripMenuItem.Enabled = True
-        メッシュ作成ToolStripMenuItem.Enabled = False
+        番号最適化ToolStripMenuItem.Enabled = False
         境界条件ToolStripMenuItem.Enabled = False
         表示VToolStripMenuItem.Enabled = False
 
@@ -34,12 +34,12 @@ Partial Public Class Form1
         ' iremeshcode is cleared before dataread, so a fresh read never carries a remesh state.
         iremeshcode = 0
         dataread()
-        ToolStripMenuItem3.Enabled = True
-        ToolStripMenuItem4.Enabled = True
-        ToolStripMenuItem5.Enabled = True
+        保存ToolStripMenuItem.Enabled = True
+        リメッシュToolStripMenuItem.Enabled = True
+        FEM解析ToolStripMenuItem.Enabled = True
 
         実行ToolStripMenuItem.Enabled = True
-        メッシュ作成ToolStripMenuItem.Enabled = True
+        番号最適化ToolStripMenuItem.Enabled = True
         境界条件ToolStripMenuItem.Enabled = True
         表示VToolStripMenuItem.Enabled = True
     End Sub
@@ -48,7 +48,7 @@ Partial Public Class Form1
         End
     End Sub
 
-    Private Sub メッシュ生成ToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles メッシュ生成ToolStripMenuItem.Click
+    Private Sub RENUMBERToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles RENUMBERToolStripMenuItem.Click
 
 
         draw1()
@@ -266,13 +266,13 @@ Partial Public Class Form1
         setup()
         optnum()
 
-        ' After the first renumbering, the mesh-generation item stays disabled.
+        ' After the first renumbering, the RENUMBER item stays disabled.
         renumflag = renumflag + 1
         draw1()
 
         Me.Cursor = Cursors.Default
         If renumflag >= 1 Then
-            メッシュ生成ToolStripMenuItem.Enabled = False
+            RENUMBERToolStripMenuItem.Enabled = False
             Return
         End If
 
@@ -288,13 +288,13 @@ Partial Public Class Form1
 
         Me.Cursor = Cursors.Default
         If renumflag >= 1 Then
-            メッシュ生成ToolStripMenuItem.Enabled = False
+            RENUMBERToolStripMenuItem.Enabled = False
             Return
         End If
     End Sub
 
 
-    Private Sub ToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem1.Click
+    Private Sub メッシュ生成番号非表示ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles メッシュ生成番号非表示ToolStripMenuItem.Click
         elmcode = 0
         nodecode = 0
         ' This rescales and redraws without renumbering.
@@ -303,7 +303,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub ToolStripMenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem2.Click
+    Private Sub メッシュ生成番号表示ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles メッシュ生成番号表示ToolStripMenuItem.Click
         elmcode = 1
         nodecode = 1
         scaleset()
@@ -508,7 +508,7 @@ Partial Public Class Form1
         ' sets it.
         loadflag = 0
         f2.ShowDialog()
-        ToolStripMenuItem5.Enabled = True
+        FEM解析ToolStripMenuItem.Enabled = True
 
     End Sub
 
@@ -516,7 +516,7 @@ Partial Public Class Form1
         Dim f3 As Form3 = New Form3
         dispflag = 0
         f3.ShowDialog()
-        ToolStripMenuItem5.Enabled = True
+        FEM解析ToolStripMenuItem.Enabled = True
     End Sub
 
     Private Sub PictureBox1_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox1.DoubleClick

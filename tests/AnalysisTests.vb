@@ -29,7 +29,7 @@ Public Class AnalysisTests
     Public Sub SecondRunTakesTheChangedLoadAlone()
         Using f = Start()
             Read(f, Sample)
-            f.ToolStripMenuItem1.PerformClick()
+            f.メッシュ生成番号非表示ToolStripMenuItem.PerformClick()
             SetMaterial(f, "1000", "0.3", "1")
             f.実行ToolStripMenuItem.PerformClick()
             Assert.Equal(0.8F, Arr(Of Single)(f, "tu")(17), 4)
@@ -76,7 +76,7 @@ Public Class AnalysisTests
         Dim dir As String, tu As Single(), first As String
         Using f = Start()
             Read(f, Sample)
-            f.ToolStripMenuItem1.PerformClick()
+            f.メッシュ生成番号非表示ToolStripMenuItem.PerformClick()
             SetLoad(f, "0", "-10", 27)
             f.実行ToolStripMenuItem.PerformClick()
             dir = Directory.GetCurrentDirectory()
@@ -135,7 +135,7 @@ Public Class AnalysisTests
     Public Sub EachStressMapDrawsItsBandsScaleAndPeak()
         Using f = Start()
             Read(f, Sample)
-            f.ToolStripMenuItem1.PerformClick()
+            f.メッシュ生成番号非表示ToolStripMenuItem.PerformClick()
             SetLoad(f, "0", "-10", 27)
             f.実行ToolStripMenuItem.PerformClick()
             Dim items = {f.MisesToolStripMenuItem, f.SigmaxToolStripMenuItem, f.SigmayToolStripMenuItem, f.TauxyToolStripMenuItem}

@@ -7,7 +7,7 @@ Public Class FileTests
             Assert.Equal(32, Value(f, "ne"))
             Assert.Equal(80.0F, Arr(Of Single)(f, "xx")(9))
             Assert.Equal(20.0F, Arr(Of Single)(f, "yy")(27))
-            f.ToolStripMenuItem2.PerformClick()
+            f.メッシュ生成番号表示ToolStripMenuItem.PerformClick()
             Assert.Equal("( 総節点数 = 27 , 総要素数 = 32 , バンド幅 = 22 )", f.ToolStripStatusLabel1.Text)
             ' The long side spans the drawing box, 6% to 86% of the picture's width.
             Assert.Equal(0.06F * f.PictureBox1.Width, Node(f, 1).X, 2)
@@ -29,14 +29,14 @@ Public Class FileTests
     Public Sub SaveThenReadGivesTheSameModel()
         Using f = Start()
             Read(f, Sample)
-            f.ToolStripMenuItem2.PerformClick()
+            f.メッシュ生成番号表示ToolStripMenuItem.PerformClick()
             SetRestraint(f, False, "0", True, "-0.25", 5)
             SetLoad(f, "30", "-40", 14)
             Dim names = {"xx", "yy", "ii", "jj", "kk", "mm", "ib", "ff", "ifix", "uu", "vv", "tf1"}
             Dim before = names.Select(Function(n) CType(Value(f, n), Array).Cast(Of Object)().Take(61).Select(Function(v) CSng(If(v, 0))).ToArray()).ToList()
             Dim saved = Path.Combine(Directory.GetCurrentDirectory(), "saved.dat")
             Answer(Of Form)(Sub(d) Choose(d, saved))
-            f.ToolStripMenuItem3.PerformClick()
+            f.保存ToolStripMenuItem.PerformClick()
 
             Read(f, saved)
             Assert.Equal({27, 1, 32, 4, 4}, {"np", "nm", "ne", "nb", "nf"}.Select(Function(n) CInt(Value(f, n))))
@@ -56,7 +56,7 @@ Public Class FileTests
             f.要素番号節点番号非表示ToolStripMenuItem.PerformClick()
             Assert.NotEqual({1, 2, 11}, {Arr(Of Integer)(f, "ii")(1), Arr(Of Integer)(f, "jj")(1), Arr(Of Integer)(f, "kk")(1)})
             Answer(Of Form5)(Sub(d) d.Button1.PerformClick())
-            f.ToolStripMenuItem4.PerformClick()
+            f.リメッシュToolStripMenuItem.PerformClick()
             Assert.Equal({1, 2, 11}, {Arr(Of Integer)(f, "ii")(1), Arr(Of Integer)(f, "jj")(1), Arr(Of Integer)(f, "kk")(1)})
             Assert.Equal("( 総節点数 = 27 , 総要素数 = 32 , バンド幅 = 22 )", f.ToolStripStatusLabel1.Text)
         End Using

@@ -147,7 +147,7 @@ Module Ui
                              d.TextBox3.Text = thickness
                              d.Button1.PerformClick()
                          End Sub)
-        f.ToolStripMenuItem6.PerformClick()
+        f.ヤング率ほかToolStripMenuItem.PerformClick()
         Return shown
     End Function
 
