@@ -220,7 +220,7 @@ Partial Public Class Form1
         ' Together they span half the picture height, starting 25% down. Example: a 400 px high
         ' picture gives 20 px boxes from y = 100 to y = 300.
         wrec2 = PictureBox1.Width / 50
-        hrec2 = PictureBox1.Height / 2 / 10
+        hrec2 = PictureBox1.Height / 2 / nlevel
 
         xp1 = 0.88 * PictureBox1.Width
         yp1 = 0.25 * PictureBox1.Height
@@ -475,7 +475,7 @@ Partial Public Class Form1
         Dim xp23, yp23 As Single
         Dim xp24, yp24 As Single
         wrec2 = PictureBox1.Width / 50
-        hrec2 = PictureBox1.Height / 2 / 10
+        hrec2 = PictureBox1.Height / 2 / nlevel
 
         xp1 = 0.88 * PictureBox1.Width
         yp1 = 0.25 * PictureBox1.Height
